@@ -43,6 +43,7 @@ Public Class Form1
             serialPort1.DataBits = selectedDataBits
             serialPort1.Parity = selectedParity
             serialPort1.StopBits = selectedStopBits
+            serialPort1.Handshake = selectedHandshaking
 
             serialPort1.Open()
             showSettings()
@@ -78,8 +79,9 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' This event runs on a thread-pool thread, so the receive box is updated through Invoke on the
-    ''' UI thread. Invoke returns only after mySetText has appended str.
+    ''' Where the port raises this event, it runs on a thread-pool thread; Timer1_Tick also calls it on
+    ''' the UI thread, since Mono never raises it. Either way the receive box is updated through Invoke
+    ''' on the UI thread, and Invoke returns only after mySetText has appended str.
     ''' </summary>
     Private Sub serialPort1_DataReceived(ByVal sender As System.Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles serialPort1.DataReceived
 
@@ -95,6 +97,12 @@ Public Class Form1
         Invoke(setTextI)
 
 
+    End Sub
+
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        If serialPort1.IsOpen AndAlso serialPort1.BytesToRead > 0 Then
+            serialPort1_DataReceived(serialPort1, Nothing)
+        End If
     End Sub
 
     Public Sub mySetText()
