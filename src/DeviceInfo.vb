@@ -4,8 +4,7 @@ Namespace DevInfo
     Public Class DeviceInfo
         ''' <summary>
         ''' The machine's serial ports, allowing only Com ports (COMn, /dev/ttyS*) and Usb ports
-        ''' (/dev/ttyUSB*, /dev/ttyACM*). The list is sorted, so every call gives the same order and a
-        ''' list box position filled from one call indexes the same port in the next.
+        ''' (/dev/ttyUSB*, /dev/ttyACM*), sorted so that they show in the same order at every start.
         ''' </summary>
         Public Shared Function ParsePorts() As String()
             Dim ports As New List(Of String)

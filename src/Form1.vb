@@ -6,7 +6,7 @@ Public Class Form1
     Dim setTextI As SetText
     Public str As String = ""
 
-    Public Delegate Sub SetText()
+    Public Delegate Sub SetText(ByVal received As String)
     Private SelectedPort_Renamed As String = ""
     Private SelectedBaudrate_Renamed As Int32
     Private SelectedParity_Renamed As System.IO.Ports.Parity
@@ -45,7 +45,11 @@ Public Class Form1
             serialPort1.StopBits = selectedStopBits
             serialPort1.Handshake = selectedHandshaking
 
-            serialPort1.Open()
+            Try
+                serialPort1.Open()
+            Catch exception As Exception
+                MessageBox.Show("Error: openPort - failed to open " & selectedPort & "." & vbLf & exception.Message)
+            End Try
             showSettings()
             If (serialPort1.IsOpen = True) Then
                 openPort.Text = "Close Port"
@@ -80,8 +84,8 @@ Public Class Form1
 
     ''' <summary>
     ''' Where the port raises this event, it runs on a thread-pool thread; Timer1_Tick also calls it on
-    ''' the UI thread, since Mono never raises it. Either way the receive box is updated through Invoke
-    ''' on the UI thread, and Invoke returns only after mySetText has appended str.
+    ''' the UI thread, since Mono never raises it. Either way the text read is handed to mySetText through
+    ''' BeginInvoke, which returns at once, so a Close on the UI thread never waits on this thread.
     ''' </summary>
     Private Sub serialPort1_DataReceived(ByVal sender As System.Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles serialPort1.DataReceived
 
@@ -92,9 +96,10 @@ Public Class Form1
             str = serialPort1.ReadExisting()
         Catch exception As Exception
             MessageBox.Show(("Error - port_DataReceived Exception: "), exception.ToString)
+            str = ""
         End Try
 
-        Invoke(setTextI)
+        BeginInvoke(setTextI, str)
 
 
     End Sub
@@ -105,9 +110,9 @@ Public Class Form1
         End If
     End Sub
 
-    Public Sub mySetText()
+    Public Sub mySetText(ByVal received As String)
 
-        richTextBox2.Text += str.ToString()
+        richTextBox2.Text += received
         moveCaretToEnd()
 
 
@@ -118,9 +123,9 @@ Public Class Form1
     End Sub
 
     Private Sub moveCaretToEnd()
-        richTextBox1.SelectionStart = richTextBox1.Text.Length
-        richTextBox1.SelectionLength = 0
-        richTextBox1.ScrollToCaret()
+        richTextBox2.SelectionStart = richTextBox2.Text.Length
+        richTextBox2.SelectionLength = 0
+        richTextBox2.ScrollToCaret()
     End Sub
 
     Public Sub New()
@@ -195,9 +200,10 @@ Public Class Form1
     End Sub
 
     Private Sub GetCOM(ByVal index As Integer)
-        Dim portList As String() = DevInfo.DeviceInfo.ParsePorts()
-        ' An empty entry at this index leaves the previous selection and label unchanged.
-        If portList(index) <> "" Then
+        ' The index is a position in listBoxPorts, which holds the ports found at start. An index
+        ' outside it (no ports, or no selection) leaves the previous selection and label unchanged.
+        Dim portList As String() = listBoxPorts.Items.Cast(Of String)().ToArray()
+        If index >= 0 AndAlso index < portList.Length AndAlso portList(index) <> "" Then
             SelectedPort_Renamed = portList(index)
             labelPort.Text = "Selected Port = " & SelectedPort_Renamed
         End If
@@ -269,7 +275,7 @@ Public Class Form1
         End Get
         Set(ByVal value As StopBits)
             SelectedStopBits_Renamed = value
-            comboBoxStopBits.Text = value.ToString()
+            comboBoxStopBits.Text = CInt(value).ToString()
         End Set
     End Property
 
@@ -317,7 +323,7 @@ Public Class Form1
         End Get
         Set(ByVal value As Handshake)
             SelectedHandshaking_Renamed = value
-            comboBoxHandshaking.Text = value.ToString()
+            comboBoxHandshaking.Text = If(value = Handshake.RequestToSend, "RTS/CTS", If(value = Handshake.XOnXOff, "Xon/Xoff", value.ToString()))
 
         End Set
     End Property
@@ -354,76 +360,80 @@ Public Class Form1
         ' Only 9600, 19200, 38400, 57600, 115200 and 62500 have a branch here. Any other text,
         ' including 1200, 2400 and 4800 from the list, sends nothing. Every branch writes at the
         ' port's current rate, not at the rate picked here.
-        If comboBoxBaudselect.Text = "9600" Then
-            ' Flushing and then sending nothing for 2000 ms keeps "+++" apart from the AT lines
-            ' that follow, so the module sees it as the command-mode escape.
-            serialPort1.Write("+++")
-            serialPort1.BaseStream.Flush()
-            System.Threading.Thread.Sleep(2000)
-            serialPort1.Write("atbd3" & vbCr)
+        Try
+            If comboBoxBaudselect.Text = "9600" Then
+                ' Flushing and then sending nothing for 2000 ms keeps "+++" apart from the AT lines
+                ' that follow, so the module sees it as the command-mode escape.
+                serialPort1.Write("+++")
+                serialPort1.BaseStream.Flush()
+                System.Threading.Thread.Sleep(2000)
+                serialPort1.Write("atbd3" & vbCr)
 
-            ' The NI and MY box text is appended exactly as typed after the command letters.
-            serialPort1.Write("atni" & NITextBox.Text & vbCr)
-            serialPort1.Write("atmy" & MYTextBox.Text & vbCr)
-            serialPort1.Write("atgt3E8" & vbCr)
+                ' The NI and MY box text is appended exactly as typed after the command letters.
+                serialPort1.Write("atni" & NITextBox.Text & vbCr)
+                serialPort1.Write("atmy" & MYTextBox.Text & vbCr)
+                serialPort1.Write("atgt3E8" & vbCr)
 
-            ' atwr goes out last in every branch, after all the setting lines.
-            serialPort1.Write("atwr" & vbCr)
-        ElseIf comboBoxBaudselect.Text = "19200" Then
-            serialPort1.Write("+++")
-            serialPort1.BaseStream.Flush()
-            System.Threading.Thread.Sleep(2000)
-            serialPort1.Write("atbd4" & vbCr)
-
-
-            serialPort1.Write("atni" & NITextBox.Text & vbCr)
-            serialPort1.Write("atmy" & MYTextBox.Text & vbCr)
-            serialPort1.Write("atwr" & vbCr)
-        ElseIf comboBoxBaudselect.Text = "38400" Then
-            serialPort1.Write("+++")
-            serialPort1.BaseStream.Flush()
-            System.Threading.Thread.Sleep(2000)
-            serialPort1.Write("atbd5" & vbCr)
+                ' atwr goes out last in every branch, after all the setting lines.
+                serialPort1.Write("atwr" & vbCr)
+            ElseIf comboBoxBaudselect.Text = "19200" Then
+                serialPort1.Write("+++")
+                serialPort1.BaseStream.Flush()
+                System.Threading.Thread.Sleep(2000)
+                serialPort1.Write("atbd4" & vbCr)
 
 
-            serialPort1.Write("atni" & NITextBox.Text & vbCr)
-            serialPort1.Write("atmy" & MYTextBox.Text & vbCr)
-            serialPort1.Write("atwr" & vbCr)
-        ElseIf comboBoxBaudselect.Text = "57600" Then
-            serialPort1.Write("+++")
-            serialPort1.BaseStream.Flush()
-            System.Threading.Thread.Sleep(2000)
-            serialPort1.Write("atbd6" & vbCr)
+                serialPort1.Write("atni" & NITextBox.Text & vbCr)
+                serialPort1.Write("atmy" & MYTextBox.Text & vbCr)
+                serialPort1.Write("atwr" & vbCr)
+            ElseIf comboBoxBaudselect.Text = "38400" Then
+                serialPort1.Write("+++")
+                serialPort1.BaseStream.Flush()
+                System.Threading.Thread.Sleep(2000)
+                serialPort1.Write("atbd5" & vbCr)
 
 
-            serialPort1.Write("atni" & NITextBox.Text & vbCr)
-            serialPort1.Write("atmy" & MYTextBox.Text & vbCr)
-            serialPort1.Write("atwr" & vbCr)
-        ElseIf comboBoxBaudselect.Text = "115200" Then
-            serialPort1.Write("+++")
-            serialPort1.BaseStream.Flush()
-            System.Threading.Thread.Sleep(2000)
-            serialPort1.Write("atbd7" & vbCr)
-
-            serialPort1.Write("atni" & NITextBox.Text & vbCr)
-            serialPort1.Write("atmy" & MYTextBox.Text & vbCr)
-            serialPort1.Write("atwr" & vbCr)
-        ElseIf comboBoxBaudselect.Text = "62500" Then
-            serialPort1.Write("+++")
-            serialPort1.BaseStream.Flush()
-            System.Threading.Thread.Sleep(2000)
-            serialPort1.Write("atbdF424" & vbCr)
+                serialPort1.Write("atni" & NITextBox.Text & vbCr)
+                serialPort1.Write("atmy" & MYTextBox.Text & vbCr)
+                serialPort1.Write("atwr" & vbCr)
+            ElseIf comboBoxBaudselect.Text = "57600" Then
+                serialPort1.Write("+++")
+                serialPort1.BaseStream.Flush()
+                System.Threading.Thread.Sleep(2000)
+                serialPort1.Write("atbd6" & vbCr)
 
 
-            serialPort1.Write("atni" & NITextBox.Text & vbCr)
-            serialPort1.Write("atmy" & MYTextBox.Text & vbCr)
-            ' Only this branch and the 9600 branch send a gt command, and each uses its own value.
-            serialPort1.Write("atgt3" & vbCr)
-            serialPort1.Write("atwr" & vbCr)
-            ' Only this branch reports back, and it does so by replacing the whole receive box
-            ' text.
-            richTextBox2.Text = "62500 SET"
-        End If
+                serialPort1.Write("atni" & NITextBox.Text & vbCr)
+                serialPort1.Write("atmy" & MYTextBox.Text & vbCr)
+                serialPort1.Write("atwr" & vbCr)
+            ElseIf comboBoxBaudselect.Text = "115200" Then
+                serialPort1.Write("+++")
+                serialPort1.BaseStream.Flush()
+                System.Threading.Thread.Sleep(2000)
+                serialPort1.Write("atbd7" & vbCr)
+
+                serialPort1.Write("atni" & NITextBox.Text & vbCr)
+                serialPort1.Write("atmy" & MYTextBox.Text & vbCr)
+                serialPort1.Write("atwr" & vbCr)
+            ElseIf comboBoxBaudselect.Text = "62500" Then
+                serialPort1.Write("+++")
+                serialPort1.BaseStream.Flush()
+                System.Threading.Thread.Sleep(2000)
+                serialPort1.Write("atbdF424" & vbCr)
+
+
+                serialPort1.Write("atni" & NITextBox.Text & vbCr)
+                serialPort1.Write("atmy" & MYTextBox.Text & vbCr)
+                ' Only this branch and the 9600 branch send a gt command, and each uses its own value.
+                serialPort1.Write("atgt3" & vbCr)
+                serialPort1.Write("atwr" & vbCr)
+                ' Only this branch reports back, and it does so by replacing the whole receive box
+                ' text.
+                richTextBox2.Text = "62500 SET"
+            End If
+        Catch
+            MessageBox.Show("Error: Config - failed to send." & vbLf & "Is the port open?")
+        End Try
 
 
         ' you can send any other "atcommands" in the same way

@@ -125,8 +125,11 @@ Public Class ModuleEnd
                 Next
             End Sub
         timer.Start()
-        action()
-        timer.Dispose()
+        Try
+            action()
+        Finally
+            timer.Dispose()
+        End Try
         Return message
     End Function
 

@@ -1,4 +1,5 @@
 Imports System.IO.Ports
+Imports System.Reflection
 Imports System.Threading
 
 Public Class PortTests
@@ -32,6 +33,12 @@ Public Class PortTests
                 Assert.Equal("STATUS : /dev/ttyUSB0  19200  2  7  2  PORT IS CLOSED", status.Text)
                 Assert.Equal(Color.Red, status.ForeColor)
                 Assert.Equal("Open Port", button.Text)
+
+                moduleEnd.Dispose()
+                Assert.Equal("Error: openPort - failed to open /dev/ttyUSB0." & vbLf & "No such file or directory",
+                             ModuleEnd.AnswerBox(AddressOf button.PerformClick, "OK"))
+                Assert.False(port.IsOpen)
+                Assert.Equal("Open Port", button.Text)
             End Using
         End Using
     End Sub
@@ -62,8 +69,12 @@ Public Class PortTests
     Public Sub Config_writes_the_module_settings(ByVal baud As String, ByVal lines As String, ByVal shown As String)
         Using moduleEnd As New ModuleEnd()
             Using form As Form1 = ModuleEnd.NewForm()
-                ModuleEnd.OpenPort(form)
                 ModuleEnd.Pick(ModuleEnd.Find(Of ComboBox)(form, "comboBoxBaudselect"), baud)
+                Dim config As Button = ModuleEnd.Find(Of Button)(form, "Button1")
+                Assert.Equal(If(lines = "", Nothing, "Error: Config - failed to send." & vbLf & "Is the port open?"),
+                             ModuleEnd.AnswerBox(AddressOf config.PerformClick, "OK"))
+
+                ModuleEnd.OpenPort(form)
                 ModuleEnd.Find(Of TextBox)(form, "MYTextBox").Text = "1234"
                 ModuleEnd.Find(Of TextBox)(form, "NITextBox").Text = "NODE1"
                 Dim duringPause As String = Nothing
@@ -72,7 +83,7 @@ Public Class PortTests
                                               duringPause = moduleEnd.Received
                                           End Sub)
                 sampler.Start()
-                ModuleEnd.Find(Of Button)(form, "Button1").PerformClick()
+                config.PerformClick()
                 sampler.Join()
 
                 Dim expected As String = If(lines = "", "", "+++" & lines.Replace(" ", vbCr) & vbCr)
@@ -97,6 +108,18 @@ Public Class PortTests
                 moduleEnd.Send("hello from module")
                 ModuleEnd.Pump(Function() receive.Text.EndsWith("module"))
                 Assert.Equal("earlier OK" & vbCr & "hello from module", receive.Text)
+
+                ' Where the port raises DataReceived on a thread of its own, that thread must not wait
+                ' for the UI thread, which may be busy closing the port.
+                moduleEnd.Send(" and more")
+                Thread.Sleep(200)
+                Dim dataReceived As MethodInfo = GetType(Form1).GetMethod("serialPort1_DataReceived", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Dim portThread As New Thread(Sub() dataReceived.Invoke(form, New Object() {ModuleEnd.SerialPortOf(form), Nothing}))
+                portThread.IsBackground = True
+                portThread.Start()
+                Assert.True(portThread.Join(2000))
+                ModuleEnd.Pump(Function() receive.Text.EndsWith("more"))
+                Assert.Equal("earlier OK" & vbCr & "hello from module and more", receive.Text)
             End Using
         End Using
     End Sub

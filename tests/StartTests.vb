@@ -29,6 +29,13 @@ Public Class StartTests
                 ModuleEnd.Pick(ModuleEnd.Find(Of ListBox)(form, "listBoxPorts"), ModuleEnd.Port)
                 Assert.Equal("Selected Port = " & ModuleEnd.Port, ModuleEnd.Find(Of Label)(form, "labelPort").Text)
             End Using
+
+            ' A port unplugged after start still stands in the list and can be chosen.
+            Using form As Form1 = ModuleEnd.NewForm()
+                moduleEnd.Dispose()
+                ModuleEnd.Pick(ModuleEnd.Find(Of ListBox)(form, "listBoxPorts"), ModuleEnd.Port)
+                Assert.Equal("Selected Port = " & ModuleEnd.Port, ModuleEnd.Find(Of Label)(form, "labelPort").Text)
+            End Using
         End Using
     End Sub
 
