@@ -7,12 +7,12 @@ Public Class Form1
     Public str As String = ""
 
     Public Delegate Sub SetText(ByVal received As String)
-    Private SelectedPort_Renamed As String = ""
-    Private SelectedBaudrate_Renamed As Int32
-    Private SelectedParity_Renamed As System.IO.Ports.Parity
-    Private SelectedStopBits_Renamed As StopBits = StopBits.One
-    Private SelectedDataBits_Renamed As Int32 = 8
-    Private SelectedHandshaking_Renamed As System.IO.Ports.Handshake = Handshake.None
+    Private _selectedPort As String = ""
+    Private _selectedBaudrate As Int32
+    Private _selectedParity As System.IO.Ports.Parity
+    Private _selectedStopBits As StopBits = StopBits.One
+    Private _selectedDataBits As Int32 = 8
+    Private _selectedHandshaking As System.IO.Ports.Handshake = Handshake.None
 
 
     Private Sub showSettings()
@@ -204,28 +204,28 @@ Public Class Form1
         ' outside it (no ports, or no selection) leaves the previous selection and label unchanged.
         Dim portList As String() = listBoxPorts.Items.Cast(Of String)().ToArray()
         If index >= 0 AndAlso index < portList.Length AndAlso portList(index) <> "" Then
-            SelectedPort_Renamed = portList(index)
-            labelPort.Text = "Selected Port = " & SelectedPort_Renamed
+            _selectedPort = portList(index)
+            labelPort.Text = "Selected Port = " & _selectedPort
         End If
     End Sub
 
     Public Property selectedPort() As String
         Get
-            Return SelectedPort_Renamed
+            Return _selectedPort
         End Get
         Set(ByVal value As String)
-            SelectedPort_Renamed = value
-            labelPort.Text = "Selected Port = " & SelectedPort_Renamed
+            _selectedPort = value
+            labelPort.Text = "Selected Port = " & _selectedPort
         End Set
     End Property
 
 
     Public Property selectedBaudrate() As Int32
         Get
-            Return SelectedBaudrate_Renamed
+            Return _selectedBaudrate
         End Get
         Set(ByVal value As Int32)
-            SelectedBaudrate_Renamed = value
+            _selectedBaudrate = value
             comboBoxBaud.Text = value.ToString()
         End Set
     End Property
@@ -236,10 +236,10 @@ Public Class Form1
 
     Public Property selectedParity() As Parity
         Get
-            Return SelectedParity_Renamed
+            Return _selectedParity
         End Get
         Set(ByVal value As Parity)
-            SelectedParity_Renamed = value
+            _selectedParity = value
             comboBoxParity.Text = value.ToString()
         End Set
     End Property
@@ -271,10 +271,10 @@ Public Class Form1
 
     Public Property selectedStopBits() As StopBits
         Get
-            Return SelectedStopBits_Renamed
+            Return _selectedStopBits
         End Get
         Set(ByVal value As StopBits)
-            SelectedStopBits_Renamed = value
+            _selectedStopBits = value
             comboBoxStopBits.Text = CInt(value).ToString()
         End Set
     End Property
@@ -300,10 +300,10 @@ Public Class Form1
 
     Public Property selectedDataBits() As Int32
         Get
-            Return SelectedDataBits_Renamed
+            Return _selectedDataBits
         End Get
         Set(ByVal value As Int32)
-            SelectedDataBits_Renamed = value
+            _selectedDataBits = value
             comboBoxDataBits.Text = value.ToString()
         End Set
     End Property
@@ -319,10 +319,10 @@ Public Class Form1
 
     Public Property selectedHandshaking() As Handshake
         Get
-            Return SelectedHandshaking_Renamed
+            Return _selectedHandshaking
         End Get
         Set(ByVal value As Handshake)
-            SelectedHandshaking_Renamed = value
+            _selectedHandshaking = value
             comboBoxHandshaking.Text = If(value = Handshake.RequestToSend, "RTS/CTS", If(value = Handshake.XOnXOff, "Xon/Xoff", value.ToString()))
 
         End Set
