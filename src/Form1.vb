@@ -248,23 +248,17 @@ Public Class Form1
         Dim s As String = comboBoxParity.Items(comboBoxParity.SelectedIndex).ToString()
         Select Case s
             Case "Even"
-                selectedParity = Parity.[Even]
-                Exit Select
+                selectedParity = Parity.Even
             Case "Mark"
                 selectedParity = Parity.Mark
-                Exit Select
             Case "None"
                 selectedParity = Parity.None
-                Exit Select
             Case "Odd"
                 selectedParity = Parity.Odd
-                Exit Select
             Case "Space"
                 selectedParity = Parity.Space
-                Exit Select
             Case Else
                 selectedParity = Parity.None
-                Exit Select
         End Select
 
     End Sub
@@ -284,16 +278,12 @@ Public Class Form1
         Select Case s
             Case "None"
                 selectedStopBits = StopBits.None
-                Exit Select
             Case "1"
                 selectedStopBits = StopBits.One
-                Exit Select
             Case "2"
                 selectedStopBits = StopBits.Two
-                Exit Select
             Case Else
                 selectedStopBits = StopBits.One
-                Exit Select
         End Select
     End Sub
 
