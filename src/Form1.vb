@@ -95,7 +95,7 @@ Public Class Form1
             ' Encoding. That may be several characters or part of a line.
             str = serialPort1.ReadExisting()
         Catch exception As Exception
-            MessageBox.Show(("Error - port_DataReceived Exception: "), exception.ToString)
+            MessageBox.Show("Error - port_DataReceived Exception: ", exception.ToString)
             str = ""
         End Try
 
@@ -190,9 +190,8 @@ Public Class Form1
     End Sub
 
     Private Shared Function GetPorts() As String()
-        Dim portList As String() = DevInfo.DeviceInfo.ParsePorts()
         ' return port array
-        Return portList
+        Return DevInfo.DeviceInfo.ParsePorts()
     End Function
 
     Private Sub listBoxPorts_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles listBoxPorts.SelectedIndexChanged
